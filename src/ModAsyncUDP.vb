@@ -97,7 +97,7 @@ Module ModAsyncUDP
 
             Dim myhex As String
             myhex = DoRetHex_ByByte(byteDat, byteDat.Length)
-            DoSetQueueDAT1(myhex)
+            DoSetQueueRCVDATA_CheckMax(myhex)
 
         Catch ex As System.Exception
 

@@ -450,15 +450,15 @@ Public Class frmMain
 
 
         Else
-            ' UDP takes one string from the DAT1 queue per tick.
-            iCount = DoRetQueueDAT1Cnt()
+            ' UDP takes one string from the received-data queue per tick.
+            iCount = DoRetQueueRCVDATACnt()
             If iCount < 1 Then
                 Exit Sub
             End If
 
             'イベントキューからデータを取り出す。
             Dim str As String
-            str = DoGetQueueDAT1()
+            str = DoGetQueueRCVDATA()
             '表示する。
             Call DoDispListen_RcvData(str)
 
@@ -652,6 +652,7 @@ lblExit:
 
         ' スレッドを立てる
         objServerThread = New Thread(AddressOf ServerThread)
+        objServerThread.IsBackground = True
 
         ' スレッドの開始
         objServerThread.Start()
@@ -659,6 +660,46 @@ lblExit:
         '100msec
         Me.tmrListen.Interval = 100
         Me.tmrListen.Start()
+
+    End Sub
+
+    ''' <summary>
+    ''' Accept loop of the TCP server, on the thread DoTCPListenStart starts. Each connection takes a
+    ''' free slot of Loc_TCPClient (empty, or no longer connected) and its ReadWrite runs on a thread
+    ''' of its own; with no free slot the connection is closed. Stopping the listener in
+    ''' DoTCPListenStop makes AcceptTcpClient throw, which ends the loop.
+    ''' </summary>
+    Private Sub ServerThread()
+        Dim objSck As System.Net.Sockets.TcpClient
+        Dim objClientThread As System.Threading.Thread
+        Dim i As Integer
+
+        Try
+            While True
+                objSck = Loc_TCPListener.AcceptTcpClient()
+
+                For i = 0 To Loc_TCPClient.GetLength(0) - 1
+                    If Loc_TCPClient(i) Is Nothing OrElse Loc_TCPClient(i).objSck.Connected = False Then
+                        Exit For
+                    End If
+                Next
+
+                If i > Loc_TCPClient.GetLength(0) - 1 Then
+                    objSck.Close()
+                Else
+                    Loc_TCPClient(i) = New ClientTcpIp
+                    Loc_TCPClient(i).intNo = i
+                    Loc_TCPClient(i).objSck = objSck
+                    Loc_TCPClient(i).objStm = objSck.GetStream()
+
+                    objClientThread = New Thread(AddressOf Loc_TCPClient(i).ReadWrite)
+                    objClientThread.IsBackground = True
+                    objClientThread.Start()
+                End If
+            End While
+        Catch ex As Exception
+
+        End Try
 
     End Sub
 
