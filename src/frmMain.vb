@@ -1179,6 +1179,19 @@ lblExit:
 
     End Sub
 
+    ''' <summary>
+    ''' Prints the window captured by ScreenCopy_PrintScreen on one page, fitted within the paper
+    ''' (LocPaperWidth x LocPaperHeight in hundredths of an inch; the page is landscape, so the
+    ''' paper's height is the page's width).
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim dScale As Double
+
+        dScale = Math.Min(LocPaperHeight / memoryImage.Width, LocPaperWidth / memoryImage.Height)
+        e.Graphics.DrawImage(memoryImage, 0, 0, CInt(memoryImage.Width * dScale), CInt(memoryImage.Height * dScale))
+        e.HasMorePages = False
+
+    End Sub
 
     Private Function DoSaveMyScreen() As Integer
         ' Returns 0 when saved, -1 on cancel or failure.
