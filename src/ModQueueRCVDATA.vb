@@ -37,7 +37,10 @@ Module ModQueueRCVDATA
     '================================================================
     Sub DoSetQueueRCVDATA(sMsg As String)
         Try
-            Loc_QueueRCVDATA.Enqueue(sMsg)
+            ' Each TCP client's thread and the UDP callback add here while the UI takes items out.
+            SyncLock Loc_QueueRCVDATA
+                Loc_QueueRCVDATA.Enqueue(sMsg)
+            End SyncLock
         Catch ex As Exception
         End Try
     End Sub
@@ -58,7 +61,9 @@ Module ModQueueRCVDATA
             If DoRetQueueRCVDATACnt() < 1 Then
                 Return ""
             End If
-            sRet = Loc_QueueRCVDATA.Dequeue()
+            SyncLock Loc_QueueRCVDATA
+                sRet = Loc_QueueRCVDATA.Dequeue()
+            End SyncLock
             Return sRet
         Catch ex As Exception
             Return ""
