@@ -919,11 +919,8 @@ lblExit:
                     ' 受信データを取得
                     intReadSize = Loc_objNetStream.Read(Loc_bytReceiveBuffer, 0, Loc_bytReceiveBuffer.Length)
 
-                    If G_DispType = 0 Then
-                        sRecv = DoRetHex_ByByte(Loc_bytReceiveBuffer, intReadSize)
-                    Else
-                        sRecv = DoRetStr_ByByte2(Loc_bytReceiveBuffer, intReadSize)
-                    End If
+                    ' DoDispClient_RcvData takes hex in both display types and converts it itself.
+                    sRecv = DoRetHex_ByByte(Loc_bytReceiveBuffer, intReadSize)
 
                     Call DoDispClient_RcvData(sRecv)
 
