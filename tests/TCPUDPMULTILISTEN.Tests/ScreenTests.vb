@@ -29,4 +29,34 @@ Public Class ScreenTests
             CloseMain(f)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SaveWritesAJpgWhereTheDialogSaysAndCancelWritesNothing()
+        WriteSettings(50210)
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "tcpudp-screens")
+        If Directory.Exists(sDir) Then Directory.Delete(sDir, True)
+        Directory.CreateDirectory(sDir)
+        Dim sFile As String = Path.Combine(sDir, "window.JPG")
+        Dim iAppDirJpgs As Integer = Directory.GetFiles(AppDir, "*.JPG").Length
+        Dim f As frmMain = ShowMain()
+        Try
+            Dim shown As List(Of String) = Nothing
+            WhenShown(Function(d) d.Text = "保存先のファイルを選択してください",
+                      Sub(d)
+                          d.Controls.OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith("Screen.JPG")).Text = sFile
+                          shown = AnswerMessage("OK")
+                          d.AcceptButton.PerformClick()
+                      End Sub)
+            f.ToolStripButton2.PerformClick()
+            Assert.Equal({sFile & vbCrLf & "ファイル保存が完了しました。"}, shown)
+            Assert.Equal(New Byte() {&HFF, &HD8}, File.ReadAllBytes(sFile).Take(2).ToArray())
+
+            WhenShown(Function(d) d.Text = "保存先のファイルを選択してください", Sub(d) d.CancelButton.PerformClick())
+            f.ToolStripButton2.PerformClick()
+            Assert.Single(Directory.GetFiles(sDir))
+            Assert.Equal(iAppDirJpgs, Directory.GetFiles(AppDir, "*.JPG").Length)
+        Finally
+            CloseMain(f)
+        End Try
+    End Sub
 End Class

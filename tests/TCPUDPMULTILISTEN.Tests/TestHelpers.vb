@@ -16,9 +16,12 @@ Friend Module TestHelpers
         Return File.ReadAllText(Path.Combine(AppDir, sName))
     End Function
 
-    ''' <summary>The settings of TCPUDP_MULTI.INI for a test that listens and sends on a port.</summary>
+    ''' <summary>
+    ''' TCPUDP_MULTI.INI for a test that listens and sends on a port, TCP, hex display and JPG save
+    ''' unless sMore, which comes first and so wins, says otherwise.
+    ''' </summary>
     Friend Sub WriteSettings(ByVal iPort As Integer, ParamArray sMore() As String)
-        WriteIni("TCPUDP_MULTI.INI", {"[SEND]", "IP=127.0.0.1", "PORT=" & iPort, "INTERVAL=1", "[RECV]", "PORT=" & iPort}.Concat(sMore).ToArray())
+        WriteIni("TCPUDP_MULTI.INI", sMore.Concat({"[SYSTEM]", "SCREENSAVE=1", "DISPTYPE=0", "[TCPUDP]", "SELECT=0", "[SEND]", "IP=127.0.0.1", "PORT=" & iPort, "INTERVAL=1", "[RECV]", "PORT=" & iPort}).ToArray())
     End Sub
 
     Friend Function ShowMain() As frmMain
@@ -80,5 +83,25 @@ Friend Module TestHelpers
                 Next
             End Sub
         tmr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next message box with the button of that text; the list it returns gets the
+    ''' message shown.
+    ''' </summary>
+    Friend Function AnswerMessage(ByVal sButton As String) As List(Of String)
+        Dim shown As New List(Of String)
+        WhenShown(Function(d) d.GetType().Name = "MessageBoxForm",
+                  Sub(d)
+                      shown.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)))
+                      CType(d.Controls.Cast(Of Control).First(Function(c) c.Text = sButton), Button).PerformClick()
+                  End Sub)
+        Return shown
+    End Function
+
+    ''' <summary>Shows a dialog of the main window through its menu item and answers it.</summary>
+    Friend Sub UseDialog(Of T As Form)(ByVal item As ToolStripMenuItem, ByVal answer As Action(Of T))
+        WhenShown(Function(d) TypeOf d Is T, Sub(d) answer(CType(d, T)))
+        item.PerformClick()
     End Sub
 End Module
