@@ -671,6 +671,7 @@ lblExit:
     ''' </summary>
     Private Sub ServerThread()
         Dim objSck As System.Net.Sockets.TcpClient
+        Dim objClient As ClientTcpIp
         Dim objClientThread As System.Threading.Thread
         Dim i As Integer
 
@@ -687,12 +688,14 @@ lblExit:
                 If i > Loc_TCPClient.GetLength(0) - 1 Then
                     objSck.Close()
                 Else
-                    Loc_TCPClient(i) = New ClientTcpIp
-                    Loc_TCPClient(i).intNo = i
-                    Loc_TCPClient(i).objSck = objSck
-                    Loc_TCPClient(i).objStm = objSck.GetStream()
+                    ' Filled before it takes the slot, which DoTCPListenStop reads on the UI thread.
+                    objClient = New ClientTcpIp
+                    objClient.intNo = i
+                    objClient.objSck = objSck
+                    objClient.objStm = objSck.GetStream()
+                    Loc_TCPClient(i) = objClient
 
-                    objClientThread = New Thread(AddressOf Loc_TCPClient(i).ReadWrite)
+                    objClientThread = New Thread(AddressOf objClient.ReadWrite)
                     objClientThread.IsBackground = True
                     objClientThread.Start()
                 End If
