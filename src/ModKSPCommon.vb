@@ -97,7 +97,7 @@ Module ModKSPCommon
         If File.Exists(sFile) Then
             sLines.AddRange(File.ReadAllLines(sFile))
         End If
-        iLine = KSPIniFindKey(sLines.ToArray(), sSection, sKey, iInsert)
+        iLine = KSPIniFindKey(sLines, sSection, sKey, iInsert)
         If iLine >= 0 Then
             sLines(iLine) = sKey & "=" & sValue
         Else
@@ -114,12 +114,12 @@ Module ModKSPCommon
     ''' Returns the line of the key in the section, or -1. iInsert is the line after the section's
     ''' last entry, or -1 when there is no such section.
     ''' </summary>
-    Private Function KSPIniFindKey(ByVal sLines() As String, ByVal sSection As String, ByVal sKey As String, ByRef iInsert As Integer) As Integer
+    Private Function KSPIniFindKey(ByVal sLines As IList(Of String), ByVal sSection As String, ByVal sKey As String, ByRef iInsert As Integer) As Integer
         Dim bInSection As Boolean = False
         Dim s1 As String
         Dim iEq As Integer
         iInsert = -1
-        For i As Integer = 0 To sLines.Length - 1
+        For i As Integer = 0 To sLines.Count - 1
             s1 = sLines(i).Trim()
             If s1.StartsWith("[") AndAlso s1.EndsWith("]") Then
                 bInSection = String.Equals(s1.Substring(1, s1.Length - 2).Trim(), sSection, StringComparison.OrdinalIgnoreCase)
