@@ -1,8 +1,4 @@
 Public Class ReceiveTests
-    Private Shared Function Hex(ByVal b() As Byte) As String
-        Return BitConverter.ToString(b).Replace("-", "")
-    End Function
-
     <Fact>
     Public Sub TcpShowsEachClientAndAnswersARegisteredRequest()
         WriteSettings(50120)

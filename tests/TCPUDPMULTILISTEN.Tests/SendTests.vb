@@ -3,7 +3,7 @@ Public Class SendTests
         Dim buf(iCount - 1) As Byte
         Assert.True(WaitFor(Function() peer.Available >= iCount))
         peer.GetStream().Read(buf, 0, iCount)
-        Return BitConverter.ToString(buf).Replace("-", "")
+        Return Hex(buf)
     End Function
 
     Private Shared Function Accept(ByVal l As TcpListener) As TcpClient

@@ -60,6 +60,11 @@ Friend Module TestHelpers
         Return True
     End Function
 
+    ''' <summary>Bytes as hex text, as the program shows them.</summary>
+    Friend Function Hex(ByVal b() As Byte) As String
+        Return BitConverter.ToString(b).Replace("-", "")
+    End Function
+
     ''' <summary>The lines of a list box without their time stamps.</summary>
     Friend Function Lines(ByVal lst As ListBox) As List(Of String)
         Return lst.Items.Cast(Of String).Select(Function(s) s.Substring(s.IndexOf(")") + 11)).ToList()
