@@ -27,6 +27,8 @@ Public Class StartTests
 
     Private Shared Function WindowNames() As String
         Dim psi As New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        ' Without a UTF-8 locale xwininfo shows a title holding 間隔 as a conversion failure.
+        psi.EnvironmentVariables("LC_ALL") = "C.UTF-8"
         Using p As Process = Process.Start(psi)
             Return p.StandardOutput.ReadToEnd()
         End Using
