@@ -1,10 +1,4 @@
 Public Class DialogTests
-    Private Shared ReadOnly Property IniLines(ByVal sName As String) As String()
-        Get
-            Return File.ReadAllLines(Path.Combine(AppDir, sName))
-        End Get
-    End Property
-
     <Fact>
     Public Sub ConfigShowsStoresAndWritesTheSettingsAndBackDiscardsEdits()
         WriteSettings(50190)
@@ -24,7 +18,7 @@ Public Class DialogTests
             Assert.Equal({"50190", "127.0.0.1", "50190", "1", "True"}, shownFields)
             Assert.Equal({50191, 50192, 7, 1}, {G_ListenPortNo, G_SendPortNo, G_SendInterval, G_DispType})
             Assert.Equal("localhost", G_SendIP)
-            Dim sIni() As String = IniLines("TCPUDP_MULTI.INI")
+            Dim sIni() As String = ReadIni("TCPUDP_MULTI.INI")
             Assert.Equal({"DISPTYPE=1", "IP=localhost", "PORT=50192", "INTERVAL=7", "PORT=50191"}, sIni.Where(Function(s) s.StartsWith("DISPTYPE") OrElse s.Contains("=5019") OrElse s.StartsWith("I")))
 
             UseDialog(Of FrmConfig)(f.基本設定ToolStripMenuItem,
@@ -54,7 +48,7 @@ Public Class DialogTests
                     d.CmdSubmit.PerformClick()
                 End Sub)
             Assert.Equal(1, G_TCP_UDP)
-            Assert.Contains("SELECT=1", IniLines("TCPUDP_MULTI.INI"))
+            Assert.Contains("SELECT=1", ReadIni("TCPUDP_MULTI.INI"))
             Assert.Equal("自動送信", f.自動ToolStripButton.Text)
             Assert.False(f.tmrAuto.Enabled)
             Assert.Contains("<TCP Client Close>" & vbCrLf, Lines(f.lstClient))
@@ -90,7 +84,7 @@ Public Class DialogTests
             Assert.Equal({"No.2の登録を削除してよろしいですか。"}, asked)
             Assert.Equal({"3", "A4", "B4"}, picked)
             Assert.Equal({"A1", "A3", "A4", ""}, G_PROTOCOL_RECV.Skip(1).Take(4))
-            Dim sIni() As String = IniLines("RESPONSE.INI")
+            Dim sIni() As String = ReadIni("RESPONSE.INI")
             Assert.Equal({"RECV02=A3", "RESP03=B4", "RECV04="}, sIni.Where(Function(s) {"RECV02=A3", "RESP03=B4", "RECV04="}.Contains(s)))
         Finally
             CloseMain(f)

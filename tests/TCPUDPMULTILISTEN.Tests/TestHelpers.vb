@@ -12,8 +12,8 @@ Friend Module TestHelpers
         File.WriteAllLines(Path.Combine(AppDir, sName), sLines)
     End Sub
 
-    Friend Function ReadIni(ByVal sName As String) As String
-        Return File.ReadAllText(Path.Combine(AppDir, sName))
+    Friend Function ReadIni(ByVal sName As String) As String()
+        Return File.ReadAllLines(Path.Combine(AppDir, sName))
     End Function
 
     ''' <summary>
