@@ -366,7 +366,14 @@ Public Class frmMain
                 Call DoTCPListenStart()
             End If
         Else
-            Call KSPUDP_RecvAsync(G_ListenPortNo)
+            Try
+                Call KSPUDP_RecvAsync(G_ListenPortNo)
+            Catch ex As Exception
+                ' The port is in use, as in DoTCPListenStart.
+                Call DoDispListen("ERR[" + Err.Description + "]")
+                Me.受信開始ToolStripButton.Enabled = True
+                Exit Sub
+            End Try
             '100msec
             Me.tmrListen.Interval = 100
             ' UDP receive is started once, and tmrListen drains its queue every 100 ms.
@@ -648,7 +655,15 @@ lblExit:
 
         Loc_TCPListenerOPENFlag = 1
         Loc_TCPListener = New System.Net.Sockets.TcpListener(localEP)
-        Loc_TCPListener.Start()
+        Try
+            Loc_TCPListener.Start()
+        Catch ex As Exception
+            ' The port is in use: the error is shown and logged, and 受信開始 can be tried again.
+            Loc_TCPListenerOPENFlag = 0
+            Call DoDispListen("ERR[" + Err.Description + "]")
+            Me.受信開始ToolStripButton.Enabled = True
+            Exit Sub
+        End Try
 
         ' スレッドを立てる
         objServerThread = New Thread(AddressOf ServerThread)
@@ -711,6 +726,9 @@ lblExit:
     ''' </summary>
     Private Sub DoTCPListenStop()
         Dim i As Integer
+
+        ' 切断 and a change of mode come here, after which listening can be started again.
+        Me.受信開始ToolStripButton.Enabled = True
 
         If Loc_TCPListenerOPENFlag = 0 Then
             Exit Sub

@@ -49,4 +49,20 @@ Public Class ReceiveTests
             CloseMain(f)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ListenPortInUseIsShownAndCanBeTriedAgain()
+        WriteSettings(50140)
+        Dim l As New TcpListener(IPAddress.Loopback, 50140)
+        l.Start()
+        Dim f As frmMain = ShowMain()
+        Try
+            f.受信開始ToolStripButton.PerformClick()
+            Assert.StartsWith("ERR[", Lines(f.lstListen).Last())
+            Assert.True(f.受信開始ToolStripButton.Enabled)
+        Finally
+            CloseMain(f)
+            l.Stop()
+        End Try
+    End Sub
 End Class

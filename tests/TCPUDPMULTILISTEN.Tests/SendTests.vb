@@ -81,7 +81,7 @@ Public Class SendTests
     End Sub
 
     <Fact>
-    Public Sub DisconnectClosesTheServersClientsAndTheClient()
+    Public Sub DisconnectClosesTheServersClientsAndTheClientAndListeningStartsAgain()
         WriteSettings(50180)
         Dim f As frmMain = ShowMain()
         Try
@@ -94,6 +94,10 @@ Public Class SendTests
                 c.ReceiveTimeout = 5000
                 Assert.Equal(0, c.GetStream().Read(New Byte(0) {}, 0, 1))
                 Assert.Contains("<TCP Client Close>" & vbCrLf, Lines(f.lstClient))
+            End Using
+            Assert.True(f.受信開始ToolStripButton.Enabled)
+            f.受信開始ToolStripButton.PerformClick()
+            Using c As New TcpClient("127.0.0.1", 50180)
             End Using
         Finally
             CloseMain(f)
