@@ -247,7 +247,7 @@ Public Class FrmResponseReg
         strMSG = "No." & Loc_CurrentNo.ToString() & "の登録を削除してよろしいですか。"
 
         intRetVal = MsgBox(strMSG, _
-                      vbYesNo + vbCritical + vbQuestion, _
+                      vbYesNo + vbQuestion, _
                       Me.Text)
 
         If intRetVal = vbYes Then
@@ -258,8 +258,9 @@ Public Class FrmResponseReg
         Call DoDelete1Line(Loc_CurrentNo)
 
         ' After the shift this reloads the same No, which now holds the pair that followed the
-        ' deleted one.
+        ' deleted one, and shows it in the fields.
         Call DoGlobal2Local()
+        Call DoDispScreen()
 
         '画面表示
         Call DoDispDataGridView()
@@ -288,8 +289,9 @@ Public Class FrmResponseReg
 
             DataGridView1.Rows(selrow).Selected = True
 
-            ' Turns the 0-based row index into the 1-based No.
-            selrow += 1 'row計算
+            ' The No is read from the row's own No cell, since a sorted grid no longer keeps the
+            ' rows in No order.
+            selrow = Val(DataGridView1.Rows(selrow).Cells(0).Value) 'row計算
 
             Loc_CurrentNo = selrow
             Call DoGlobal2Local()

@@ -65,6 +65,7 @@ Public Class DialogTests
         Dim f As frmMain = ShowMain()
         Try
             Dim asked As List(Of String) = Nothing
+            Dim shownAfterDelete() As String = Nothing
             Dim picked() As String = Nothing
             UseDialog(Of FrmResponseReg)(f.レスポンス登録ToolStripMenuItem,
                 Sub(d)
@@ -75,13 +76,17 @@ Public Class DialogTests
                     d.txtNo.Text = "2"
                     asked = AnswerMessage("Yes")
                     d.btnDel.PerformClick()
-                    ' A double-click on the row of No 3, as the grid raises it.
-                    d.DataGridView1.Rows(2).Selected = True
-                    GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(d.DataGridView1, {New DataGridViewCellEventArgs(1, 2)})
+                    shownAfterDelete = {d.txtRECV.Text, d.txtRESP.Text}
+                    ' A double-click on the row of No 3 of the grid sorted by the request, as the grid raises it.
+                    d.DataGridView1.Sort(d.DataGridView1.Columns(1), ComponentModel.ListSortDirection.Descending)
+                    Dim iRow As Integer = d.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "03").Index
+                    d.DataGridView1.Rows(iRow).Selected = True
+                    GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(d.DataGridView1, {New DataGridViewCellEventArgs(1, iRow)})
                     picked = {d.txtNo.Text, d.txtRECV.Text, d.txtRESP.Text}
                     d.btnSET.PerformClick()
                 End Sub)
             Assert.Equal({"No.2の登録を削除してよろしいですか。"}, asked)
+            Assert.Equal({"A3", "B3"}, shownAfterDelete)
             Assert.Equal({"3", "A4", "B4"}, picked)
             Assert.Equal({"A1", "A3", "A4", ""}, G_PROTOCOL_RECV.Skip(1).Take(4))
             Dim sIni() As String = ReadIni("RESPONSE.INI")
