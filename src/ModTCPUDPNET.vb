@@ -212,8 +212,8 @@ Module ModTCPUDPNET
     End Function
 
     ''' <summary>
-    ''' Only 0-9, A-F and their full-width forms are digits here; lower-case a-f are not matched. An
-    ''' empty string gives 0.
+    ''' Only 0-9, A-F and their full-width forms are digits here; any other character, lower-case
+    ''' a-f among them, is skipped. An empty string gives 0.
     ''' </summary>
     Public Function DoRetValHex(ByVal strVal As String) As Integer
         '******************************************************************
@@ -231,7 +231,7 @@ Module ModTCPUDPNET
                 x2 = DoRetStrNumHex(strVal.Substring(x1 - 1, 1))
                 ' "1A" gives 1*16+10 = 26. Once the value passes Integer range the overflow is
                 ' caught, and the value reached so far is returned.
-                i1 = i1 * 16 + x2
+                If x2 >= 0 Then i1 = i1 * 16 + x2
             Next x1
         Catch ex As Exception
             ex1 = ex
@@ -252,8 +252,8 @@ Module ModTCPUDPNET
 
             For x1 = 1 To strVal.Length
                 x2 = DoRetStrNum(strVal.Substring(x1 - 1, 1))
-                ' "123" gives 123, and the full-width "１２３" gives the same.
-                i1 = i1 * 10 + x2
+                ' "123" gives 123, and the full-width "１２３" gives the same; "-1 2" gives 12.
+                If x2 >= 0 Then i1 = i1 * 10 + x2
             Next x1
         Catch ex As Exception
             ex1 = ex

@@ -9,6 +9,12 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub NumbersFromTextSkipWhatIsNotADigit()
+        Assert.Equal(&H1A, DoRetValHex("1-Ａ"))
+        Assert.Equal(12, DoRetValDec("-1 ２"))
+    End Sub
+
+    <Fact>
     Public Sub QueuePastItsMaximumIsEmptiedBeforeTheNextItem()
         DoClearQueueRCVDATA()
         For i As Integer = 0 To GC_MAX_QUEUE
