@@ -50,7 +50,7 @@ Module ModAsyncUDP
     Public Sub KSPUDP_RecvAsync(intUDPRecvPort As Integer)
         'すでに受信をしていれば、なにもしない
         If udpClientRecv IsNot Nothing Then
-            ' Only one receive socket per run. A later call with another port is ignored.
+            ' Only one receive socket until KSPUDP_Close. A later call with another port is ignored.
             Return
         End If
 
@@ -103,7 +103,11 @@ Module ModAsyncUDP
 
         End Try
         '再びデータ受信を開始する
-        sock.BeginReceive(AddressOf KSPUDP_RecvCallback, sock)
+        Try
+            sock.BeginReceive(AddressOf KSPUDP_RecvCallback, sock)
+        Catch ex As ObjectDisposedException
+            ' Closed while this datagram was handled, which also ends the receive loop.
+        End Try
     End Sub
 
     'UDPで送信するための通信 一瞬で送って終わり
@@ -233,12 +237,14 @@ Module ModAsyncUDP
             If udpClient IsNot Nothing Then
                 'UdpClientを閉じる
                 udpClient.Close()
+                udpClient = Nothing
             End If
             ' Closing the receive client also ends its receive loop through the callback's
             ' exception handling.
             If udpClientRecv IsNot Nothing Then
                 'UdpClientを閉じる
                 udpClientRecv.Close()
+                udpClientRecv = Nothing
             End If
         Catch ex As System.Exception
 
