@@ -62,11 +62,17 @@ Public Class FrmConfig
         txtINTERVAL.Text = txtINTERVAL.Text.Trim
 
         ' Val reads only the leading number, so "50000abc" gives 50000 and "abc" or an empty box
-        ' gives 0. CInt then rounds, so an interval of "2.6" becomes 3.
-        Loc_ListenPortNo = CInt(Val(txtRECVPort.Text))
-        Loc_SendIP = txtSENDIP.Text
-        Loc_SendPortNo = CInt(Val(txtSENDPort.Text))
-        Loc_SendInterval = CInt(Val(txtINTERVAL.Text))
+        ' gives 0. CInt then rounds, so an interval of "2.6" becomes 3; a number past Integer range
+        ' is refused.
+        Try
+            Loc_ListenPortNo = CInt(Val(txtRECVPort.Text))
+            Loc_SendIP = txtSENDIP.Text
+            Loc_SendPortNo = CInt(Val(txtSENDPort.Text))
+            Loc_SendInterval = CInt(Val(txtINTERVAL.Text))
+        Catch ex As OverflowException
+            DoERRMsg0()
+            Return -1
+        End Try
 
         Return 0
 

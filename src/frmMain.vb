@@ -71,7 +71,8 @@ Public Class frmMain
         ''' <summary>
         ''' Each pass reads up to 1024 bytes, queues them as hex and writes back any registered
         ''' reply. Read returning 0 means the peer closed, which ends the loop. Any exception also
-        ''' ends it silently, including one from a stream closed by DoTCPListenStop.
+        ''' ends it and closes the stream and socket, including one from a stream closed by
+        ''' DoTCPListenStop.
         ''' </summary>
         Public Sub ReadWrite()
             Dim bytReceiveBuffer() As Byte
@@ -119,7 +120,8 @@ Public Class frmMain
                 End While
 
             Catch ex As Exception
-
+                objStm.Close()
+                objSck.Close()
             End Try
 
         End Sub
@@ -874,8 +876,8 @@ lblExit:
         ' TCP オープン
         Try
             Loc_objTcpClient = New TcpClient()
-            ' Connect blocks the UI thread until it succeeds or fails. A failure is swallowed and
-            ' leaves the flag at 0, which callers check.
+            ' Connect blocks the UI thread until it succeeds or fails. A failure closes the client
+            ' and leaves the flag at 0, which callers check.
             Loc_objTcpClient.Connect(Loc_TCPIPClientAdr, Loc_TCPClientPort)
 
             ' The stream is fetched on the first send.
@@ -890,6 +892,7 @@ lblExit:
 
 
         Catch ex As Exception
+            If Loc_objTcpClient IsNot Nothing Then Loc_objTcpClient.Close()
         End Try
 
 
@@ -1234,7 +1237,7 @@ lblExit:
         End If
 
 
-        Dim MyScreen As Bitmap
+        Dim MyScreen As Bitmap = Nothing
         Dim str As String
 
         Try
@@ -1250,6 +1253,7 @@ lblExit:
                    "JPGファイルの保存")
             DoSaveMyScreen = 0
         Catch ex As Exception
+            If MyScreen IsNot Nothing Then MyScreen.Dispose()
             str = sMyFullName & vbCrLf & G_MSG_COMMON_SAVENG & vbCrLf & ex.Message
 
             MsgBox(str, _
