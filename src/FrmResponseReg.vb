@@ -96,7 +96,13 @@ Public Class FrmResponseReg
 
         ' Val reads only the leading number. "3abc" gives 3, while text with no number gives 0 and
         ' is rejected.
-        Dim intLoc_CurrentNo As Integer = Val(txtNo.Text)
+        Dim intLoc_CurrentNo As Integer
+        Try
+            intLoc_CurrentNo = Val(txtNo.Text)
+        Catch ex As OverflowException
+            ' Past Integer range, refused below like any number outside 1-10.
+            intLoc_CurrentNo = 0
+        End Try
 
         If intLoc_CurrentNo < 1 Or intLoc_CurrentNo > 10 _
             Then
@@ -117,7 +123,13 @@ Public Class FrmResponseReg
 
         DoGetScreen1 = 0
 
-        Dim intLoc_CurrentNo As Integer = Val(txtNo.Text)
+        Dim intLoc_CurrentNo As Integer
+        Try
+            intLoc_CurrentNo = Val(txtNo.Text)
+        Catch ex As OverflowException
+            ' Past Integer range, refused below like any number outside 1-10.
+            intLoc_CurrentNo = 0
+        End Try
         Dim strLoc_CurrentNoRecv As String = txtRECV.Text
         Dim strLoc_CurrentNoresp As String = txtRESP.Text
 
