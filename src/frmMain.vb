@@ -298,7 +298,12 @@ Public Class frmMain
         If G_TCP_UDP = 0 Then
             iRet = DoSendTCP1_Bin(sSend)
         Else
-            Call KSPUDP_Send_BINHEX(sSend, G_SendIP, G_SendPortNo)
+            Try
+                Call KSPUDP_Send_BINHEX(sSend, G_SendIP, G_SendPortNo)
+            Catch ex As Exception
+                ' A host that does not resolve or a port out of range; the TCP send shows its errors too.
+                Call DoDispTextClient("ERR[" + Err.Description + "]")
+            End Try
         End If
 
         Me.送信ToolStripButton.Enabled = True

@@ -59,6 +59,19 @@ Public Class SendTests
     End Sub
 
     <Fact>
+    Public Sub UdpSendToAPortOutOfRangeIsShownAsAnError()
+        WriteSettings(50171, "[TCPUDP]", "SELECT=1", "[SEND]", "PORT=70000")
+        Dim f As frmMain = ShowMain()
+        Try
+            f.送信ToolStripButton.PerformClick()
+            Assert.StartsWith("ERR[", Lines(f.lstClient).Last())
+            Assert.True(f.送信ToolStripButton.Enabled)
+        Finally
+            CloseMain(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AutoSendRepeatsAfterTheIntervalWithTheMessageLocked()
         WriteSettings(50175)
         Dim l As New TcpListener(IPAddress.Loopback, 50175)
