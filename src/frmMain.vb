@@ -356,8 +356,8 @@ Public Class frmMain
     Private Sub 受信開始ToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles 受信開始ToolStripButton.Click
         Dim sListen As String
 
-        ' Only ports below 1 are rejected here.
-        If G_ListenPortNo < 1 Then
+        ' A port outside 1-65535 is rejected here; a TCP listen on it would throw.
+        If G_ListenPortNo < 1 Or G_ListenPortNo > 65535 Then
             MsgBox("正しいポート番号を指定してください。", MsgBoxStyle.Critical, Me.Text)
             Exit Sub
         End If

@@ -36,18 +36,20 @@ Public Class ReceiveTests
     End Sub
 
     <Fact>
-    Public Sub ListenPortBelowOneIsRefused()
-        WriteSettings(0)
-        Dim f As frmMain = ShowMain()
-        Try
-            Dim shown As List(Of String) = AnswerMessage("OK")
-            f.受信開始ToolStripButton.PerformClick()
-            Assert.Equal({"正しいポート番号を指定してください。"}, shown)
-            Assert.True(f.受信開始ToolStripButton.Enabled)
-            Assert.Empty(f.lstListen.Items)
-        Finally
-            CloseMain(f)
-        End Try
+    Public Sub ListenPortOutOfRangeIsRefused()
+        For Each iPort As Integer In {0, 70000}
+            WriteSettings(iPort)
+            Dim f As frmMain = ShowMain()
+            Try
+                Dim shown As List(Of String) = AnswerMessage("OK")
+                f.受信開始ToolStripButton.PerformClick()
+                Assert.Equal({"正しいポート番号を指定してください。"}, shown)
+                Assert.True(f.受信開始ToolStripButton.Enabled)
+                Assert.Empty(f.lstListen.Items)
+            Finally
+                CloseMain(f)
+            End Try
+        Next
     End Sub
 
     <Fact>
