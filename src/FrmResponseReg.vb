@@ -88,6 +88,17 @@ Public Class FrmResponseReg
         txtRESP.Text = Loc_CurrentResp
 
     End Sub
+    ''' <summary>
+    ''' The No box as a number; a number past Integer range gives 0, which callers refuse like any
+    ''' number outside 1-10.
+    ''' </summary>
+    Private Function DoRetScreenNo() As Integer
+        Try
+            Return Val(txtNo.Text)
+        Catch ex As OverflowException
+            Return 0
+        End Try
+    End Function
     Private Function DoGetScreen0() As Integer
 
         txtNo.Text = txtNo.Text.Trim()
@@ -96,13 +107,7 @@ Public Class FrmResponseReg
 
         ' Val reads only the leading number. "3abc" gives 3, while text with no number gives 0 and
         ' is rejected.
-        Dim intLoc_CurrentNo As Integer
-        Try
-            intLoc_CurrentNo = Val(txtNo.Text)
-        Catch ex As OverflowException
-            ' Past Integer range, refused below like any number outside 1-10.
-            intLoc_CurrentNo = 0
-        End Try
+        Dim intLoc_CurrentNo As Integer = DoRetScreenNo()
 
         If intLoc_CurrentNo < 1 Or intLoc_CurrentNo > 10 _
             Then
@@ -123,13 +128,7 @@ Public Class FrmResponseReg
 
         DoGetScreen1 = 0
 
-        Dim intLoc_CurrentNo As Integer
-        Try
-            intLoc_CurrentNo = Val(txtNo.Text)
-        Catch ex As OverflowException
-            ' Past Integer range, refused below like any number outside 1-10.
-            intLoc_CurrentNo = 0
-        End Try
+        Dim intLoc_CurrentNo As Integer = DoRetScreenNo()
         Dim strLoc_CurrentNoRecv As String = txtRECV.Text
         Dim strLoc_CurrentNoresp As String = txtRESP.Text
 
