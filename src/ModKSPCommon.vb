@@ -11,7 +11,7 @@ Module ModKSPCommon
     ''' <summary>
     ''' The command-line arguments from index 1, filled by KSPGetCommandLine.
     ''' </summary>
-    Public JALDETRO_Cmd() As String
+    Public G_CmdLineArgs() As String
 
     ''' <summary>
     ''' The log level that is always written.
@@ -54,11 +54,11 @@ Module ModKSPCommon
     End Sub
 
     ''' <summary>
-    ''' Returns the count of command-line arguments and puts them in JALDETRO_Cmd from index 1.
+    ''' Returns the count of command-line arguments and puts them in G_CmdLineArgs from index 1.
     ''' </summary>
     Public Function KSPGetCommandLine() As Integer
-        JALDETRO_Cmd = Environment.GetCommandLineArgs()
-        Return JALDETRO_Cmd.Length - 1
+        G_CmdLineArgs = Environment.GetCommandLineArgs()
+        Return G_CmdLineArgs.Length - 1
     End Function
 
     ''' <summary>

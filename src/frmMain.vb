@@ -242,7 +242,7 @@ Public Class frmMain
         If lRet > 0 Then
             ' A command-line argument of exactly "UDP" starts in UDP mode; anything else leaves
             ' TCP.
-            If JALDETRO_Cmd(1) = C_TITLE_UDP Then
+            If G_CmdLineArgs(1) = C_TITLE_UDP Then
                 G_TCP_UDP = 1
             End If
         End If
