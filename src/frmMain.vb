@@ -29,7 +29,7 @@ Public Class frmMain
     ''' Used in tmrAuto_Tick as ticks per second. With a 100 ms tick, a G_SendInterval of 3 gives 30
     ''' ticks, so one send every 3000 ms.
     ''' </summary>
-    Private Const C_MINRCVLEN As Integer = &HA
+    Private Const C_TICKSPERSEC As Integer = 10
 
     'オートモードのシステムカウンタ
     Private Loc_SystemCount As Integer
@@ -608,7 +608,7 @@ lblExit:
         Loc_SystemCount = 0
 
         ''間隔が変わっていた場合よう
-        Loc_ClientInterval = G_SendInterval * C_MINRCVLEN
+        Loc_ClientInterval = G_SendInterval * C_TICKSPERSEC
 
         ' The hidden text box works as a one-shot flag. TextChanged fires only when the text
         ' changes, so while the last event is still being handled the marker is already set and no
