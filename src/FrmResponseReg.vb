@@ -7,16 +7,16 @@ Public Class FrmResponseReg
     Private Sub DoDelete1Line(ByVal intDeleteLine As Integer)
         Dim i As Integer
 
-        If intDeleteLine < 10 Then
-            For i = intDeleteLine To 9
+        If intDeleteLine < GC_PROTOCOL_MAXNUM Then
+            For i = intDeleteLine To GC_PROTOCOL_MAXNUM - 1
                 G_PROTOCOL_RECV(i) = G_PROTOCOL_RECV(i + 1) 'RECV M
                 G_PROTOCOL_RESP(i) = G_PROTOCOL_RESP(i + 1) 'RESP　VAL
             Next
         End If
 
         ' Slot 10 is blanked last because the loop has already copied it down into slot 9.
-        G_PROTOCOL_RECV(10) = ""
-        G_PROTOCOL_RESP(10) = ""
+        G_PROTOCOL_RECV(GC_PROTOCOL_MAXNUM) = ""
+        G_PROTOCOL_RESP(GC_PROTOCOL_MAXNUM) = ""
 
     End Sub
     Private Sub FrmResponseReg_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
@@ -64,8 +64,8 @@ Public Class FrmResponseReg
             Loc_CurrentNo = 1
         End If
 
-        If Loc_CurrentNo > 10 Then
-            Loc_CurrentNo = 10
+        If Loc_CurrentNo > GC_PROTOCOL_MAXNUM Then
+            Loc_CurrentNo = GC_PROTOCOL_MAXNUM
         End If
 
     End Sub
@@ -109,7 +109,7 @@ Public Class FrmResponseReg
         ' is rejected.
         Dim intLoc_CurrentNo As Integer = DoRetScreenNo()
 
-        If intLoc_CurrentNo < 1 Or intLoc_CurrentNo > 10 _
+        If intLoc_CurrentNo < 1 Or intLoc_CurrentNo > GC_PROTOCOL_MAXNUM _
             Then
             Call DoERRMsg0()
             txtNo.Focus()
@@ -132,7 +132,7 @@ Public Class FrmResponseReg
         Dim strLoc_CurrentNoRecv As String = txtRECV.Text
         Dim strLoc_CurrentNoresp As String = txtRESP.Text
 
-        If intLoc_CurrentNo < 1 Or intLoc_CurrentNo > 10 _
+        If intLoc_CurrentNo < 1 Or intLoc_CurrentNo > GC_PROTOCOL_MAXNUM _
             Then
             Call DoERRMsg0()
             txtNo.Focus()
@@ -177,7 +177,7 @@ Public Class FrmResponseReg
 
         DataGridView1.Rows.Clear()
 
-        For i As Integer = 1 To 10
+        For i As Integer = 1 To GC_PROTOCOL_MAXNUM
 
             If i > C_GRIDIDSP_MAX Then
                 Exit For

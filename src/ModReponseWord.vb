@@ -12,8 +12,8 @@ Module ModReponseWord
     ''' <summary>
     ''' Only indices 1 to GC_PROTOCOL_MAXNUM are used. Index 0 is never read or written.
     ''' </summary>
-    Public G_PROTOCOL_RECV(10) As String
-    Public G_PROTOCOL_RESP(10) As String
+    Public G_PROTOCOL_RECV(GC_PROTOCOL_MAXNUM) As String
+    Public G_PROTOCOL_RESP(GC_PROTOCOL_MAXNUM) As String
 
     Private G_DefaultRespText As String = "30313233343536373839414243444546" '文字列「0123456789ABCDEF」をhex化
 

@@ -199,7 +199,7 @@ Public Class frmMain
             Me.Text = C_TITLE_UDP
         End If
 
-        Me.Text = Me.Text + " Ver.1.0.0"
+        Me.Text = Me.Text + " Ver." + GC_VerNo
         Me.Text = Me.Text + " (ListenPort:" + G_ListenPortNo.ToString + ")"
         Me.Text = Me.Text + "(Send IP:" + G_SendIP + ",Port:" + G_SendPortNo.ToString + ",間隔:" + G_SendInterval.ToString + "Sec)"
 
