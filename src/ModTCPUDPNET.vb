@@ -222,11 +222,8 @@ Module ModTCPUDPNET
         Dim i1 As Integer = 0
         Dim x1 As Integer
         Dim x2 As Integer
-        Dim ex1 As Exception
 
         Try
-            x2 = 0
-
             For x1 = 1 To strVal.Length
                 x2 = DoRetStrNumHex(strVal.Substring(x1 - 1, 1))
                 ' "1A" gives 1*16+10 = 26. Once the value passes Integer range the overflow is
@@ -234,7 +231,6 @@ Module ModTCPUDPNET
                 If x2 >= 0 Then i1 = i1 * 16 + x2
             Next x1
         Catch ex As Exception
-            ex1 = ex
         End Try
         DoRetValHex = i1
     End Function
@@ -245,31 +241,25 @@ Module ModTCPUDPNET
         Dim i1 As Integer = 0
         Dim x1 As Integer
         Dim x2 As Integer
-        Dim ex1 As Exception
 
         Try
-            x2 = 0
-
             For x1 = 1 To strVal.Length
                 x2 = DoRetStrNum(strVal.Substring(x1 - 1, 1))
                 ' "123" gives 123, and the full-width "１２３" gives the same; "-1 2" gives 12.
                 If x2 >= 0 Then i1 = i1 * 10 + x2
             Next x1
         Catch ex As Exception
-            ex1 = ex
         End Try
         DoRetValDec = i1
     End Function
 
 
     Public Function DoRetStrNumHex(ByVal sCHAR1 As String) As Integer
-        Dim s1 As String
-        s1 = sCHAR1
-        DoRetStrNumHex = DoRetStrNum(s1)
+        DoRetStrNumHex = DoRetStrNum(sCHAR1)
         ' Digits are tried first, so 0-9 share the DoRetStrNum table and only the letters are
         ' matched here.
         If DoRetStrNumHex < 0 Then
-            Select Case s1
+            Select Case sCHAR1
                 Case "A" : DoRetStrNumHex = 10
                 Case "B" : DoRetStrNumHex = 11
                 Case "C" : DoRetStrNumHex = 12
@@ -295,9 +285,7 @@ Module ModTCPUDPNET
     End Function
 
     Public Function DoRetStrNum(ByVal sCHAR1 As String) As Integer
-        Dim s1 As String
-        s1 = sCHAR1
-        Select Case s1
+        Select Case sCHAR1
             Case "0" : DoRetStrNum = 0
             Case "1" : DoRetStrNum = 1
             Case "2" : DoRetStrNum = 2

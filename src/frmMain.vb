@@ -152,7 +152,6 @@ Public Class frmMain
     '##################################################################################################################
     Private Sub SendMessage()
         Dim Buffer() As Byte
-        Dim myrem As String
         Dim nPort As Integer
         Dim sHost As String = G_SendIP.Trim
         nPort = G_SendPortNo
@@ -160,7 +159,6 @@ Public Class frmMain
         Dim objNetStream As NetworkStream = objTcpClient.GetStream()
 
         Dim str1 As String
-        Dim nLen As Integer
 
         str1 = Trim(txtMessage.Text)
         Try
@@ -189,7 +187,6 @@ Public Class frmMain
     End Sub
 
     Private Sub DoDispTitle()
-        Dim s1, s2 As String
 
 
         ' 0 means TCP and any other value UDP, the same rule the send and listen paths use.
@@ -354,7 +351,6 @@ Public Class frmMain
 
 
     Private Sub 受信開始ToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles 受信開始ToolStripButton.Click
-        Dim sListen As String
 
         ' A port outside 1-65535 is rejected here; a TCP listen on it would throw.
         If G_ListenPortNo < 1 Or G_ListenPortNo > 65535 Then
@@ -592,7 +588,6 @@ lblExit:
     ''' </summary>
     Private Sub tmrAuto_Tick(sender As Object, e As EventArgs) Handles tmrAuto.Tick
 
-        Dim Snd As String
 
         Loc_SystemCount = Loc_SystemCount + 1
 
@@ -865,7 +860,6 @@ lblExit:
 
     ' TCPオープン用関数
     Private Sub DoTCPOpen1()
-        Dim i As Integer
 
         Loc_TCPIPClientAdr = G_SendIP.Trim()
         Loc_TCPClientPort = G_SendPortNo
@@ -995,7 +989,6 @@ lblExit:
 
     Private Function DoSendTCPClient_Bin_Sub(ByVal buff As String) As Integer
 
-        Dim Send_Data() As Byte
         Dim i As Integer
         Dim bytSndBuffer() As Byte
 
@@ -1038,18 +1031,10 @@ lblExit:
 
             ' 送信データを作成する
 
-            Send_Data = System.Text.Encoding.Default.GetBytes(buff)
-
-
-            If G_DispType = 0 Then
-                Call DoDispClient_SndData(buff)
-            Else
-                Call DoDispClient_SndData(buff)
-            End If
+            Call DoDispClient_SndData(buff)
 
 
             Dim iHexStrLen As Integer
-            Dim iHex1 As Integer
 
             Dim j As Integer
 
